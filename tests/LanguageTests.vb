@@ -34,10 +34,13 @@ Public Class LanguageTests
         GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, {EventArgs.Empty})
     End Sub
 
-    Private Function MakeFile(name As String, ParamArray lines As String()) As String
+    Private Sub MakeFile(name As String, ParamArray lines As String())
         File.WriteAllLines(name, lines)
         madeFiles.Add(name)
-        Return name
+    End Sub
+
+    Private Shared Function Labels(form As Global.Language.Language) As String()
+        Return {form.Lb1.Text, form.Lb2.Text, form.Lb3.Text, form.Lb4.Text}
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -112,30 +115,22 @@ Public Class LanguageTests
         Dim form As Global.Language.Language = Open()
         Choose(form, "English")
 
-        Assert.Equal("Language : English", form.Lb1.Text)
-        Assert.Equal("Translated by : English translator", form.Lb2.Text)
-        Assert.Equal("Webpage : http://www.example.com", form.Lb3.Text)
-        Assert.Equal("Email : translator@example.com", form.Lb4.Text)
+        Assert.Equal({"Language : English", "Translated by : English translator", "Webpage : http://www.example.com", "Email : translator@example.com"}, Labels(form))
     End Sub
 
     <Fact>
     Public Sub Choose_ReadsPastTheMarkerInAnyCase_AndIndexZeroReadsNoFile()
+        ' Only a search that minds the letter case reaches the marker on the last line.
         MakeFile(Path.Combine(folder, "Test.txt"), "Heading", "[Translation]", "not shown",
                  "Language : Test{ENTER}Two", "Translated by : A{ENTER}B", "Webpage : w", "Email : e", "[TRANSLATION]")
         Dim form As Global.Language.Language = Open()
 
         Choose(form, "Test")
-        Assert.Equal("Language : Test" & vbCrLf & "Two", form.Lb1.Text)
-        Assert.Equal("Translated by : A" & vbCrLf & "B", form.Lb2.Text)
-        Assert.Equal("Webpage : w", form.Lb3.Text)
-        Assert.Equal("Email : e", form.Lb4.Text)
+        Assert.Equal({"Language : Test" & vbCrLf & "Two", "Translated by : A" & vbCrLf & "B", "Webpage : w", "Email : e"}, Labels(form))
 
         ' There is no "Việt Nam.txt": reading one would throw.
         form.CbBlang.SelectedIndex = 0
-        Assert.Equal("Language : Việt Nam", form.Lb1.Text)
-        Assert.Equal("My mother language", form.Lb2.Text)
-        Assert.Equal("", form.Lb3.Text)
-        Assert.Equal("", form.Lb4.Text)
+        Assert.Equal({"Language : Việt Nam", "My mother language", "", ""}, Labels(form))
     End Sub
 
     <Fact>
