@@ -11,7 +11,8 @@ Imports Xunit
 Public Class LanguageTests
     Implements IDisposable
 
-    Private Const KeyName As String = "HKEY_CURRENT_USER\Software\KN\RegToy"
+    Private Const SubKey As String = "Software\KN\RegToy"
+    Private Const KeyName As String = "HKEY_CURRENT_USER\" & SubKey
     Private ReadOnly saved As Object = Registry.GetValue(KeyName, "Language", Nothing)
     Private ReadOnly folder As String = Path.Combine(Path.GetDirectoryName(GetType(Global.Language.Language).Assembly.Location), "Language")
     Private ReadOnly forms As New List(Of Form)
@@ -53,7 +54,7 @@ Public Class LanguageTests
         If saved IsNot Nothing Then
             Registry.SetValue(KeyName, "Language", saved)
         Else
-            Using key As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\KN\RegToy", True)
+            Using key As RegistryKey = Registry.CurrentUser.OpenSubKey(SubKey, True)
                 If key IsNot Nothing Then key.DeleteValue("Language", False)
             End Using
         End If
@@ -90,10 +91,10 @@ Public Class LanguageTests
     Public Sub List_SelectsVietNamWhenNothingIsSaved()
         ' First the value is missing, then the whole key (Windows gives Nothing for it).
         Registry.SetValue(KeyName, "Language", "English")
-        Registry.CurrentUser.OpenSubKey("Software\KN\RegToy", True).DeleteValue("Language")
+        Registry.CurrentUser.OpenSubKey(SubKey, True).DeleteValue("Language")
         Assert.Equal("Việt Nam", Open().CbBlang.SelectedItem)
 
-        Registry.CurrentUser.DeleteSubKeyTree("Software\KN\RegToy")
+        Registry.CurrentUser.DeleteSubKeyTree(SubKey)
         Assert.Equal("Việt Nam", Open().CbBlang.SelectedItem)
     End Sub
 
