@@ -42,19 +42,19 @@ Public Class Language
             Lb4.Text = ""
             Return
         End If
-        Dim r As StreamReader = File.OpenText(My.Application.Info.DirectoryPath & "\Language\" & CbBlang.Text & ".txt")
-        ' Skip lines up to the first one that reads "[TRANSLATION]" in any letter case. The
-        ' translation file must contain this marker line.
-        Do While r.ReadLine.ToUpper <> "[TRANSLATION]"
-        Loop
-        ' The line right after the marker is not shown. The next four lines are language,
-        ' translator, web page and email.
-        r.ReadLine()
-        Lb1.Text = r.ReadLine().Replace("{ENTER}", vbCrLf)
-        Lb2.Text = r.ReadLine().Replace("{ENTER}", vbCrLf)
-        Lb3.Text = r.ReadLine()
-        Lb4.Text = r.ReadLine()
-        r.Close()
+        Using r As StreamReader = File.OpenText(My.Application.Info.DirectoryPath & "\Language\" & CbBlang.Text & ".txt")
+            ' Skip lines up to the first one that reads "[TRANSLATION]" in any letter case. The
+            ' translation file must contain this marker line.
+            Do While r.ReadLine.ToUpper <> "[TRANSLATION]"
+            Loop
+            ' The line right after the marker is not shown. The next four lines are language,
+            ' translator, web page and email.
+            r.ReadLine()
+            Lb1.Text = r.ReadLine().Replace("{ENTER}", vbCrLf)
+            Lb2.Text = r.ReadLine().Replace("{ENTER}", vbCrLf)
+            Lb3.Text = r.ReadLine()
+            Lb4.Text = r.ReadLine()
+        End Using
     End Sub
 
     Private Sub Lb3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Lb3.Click
@@ -83,6 +83,6 @@ Public Class Language
     End Sub
 
     Private Declare Auto Function SetProcessWorkingSetSize Lib "kernel32.dll" ( _
-    ByVal procHandle As IntPtr, ByVal min As Int32, ByVal max As Int32) As Boolean
+    ByVal procHandle As IntPtr, ByVal min As IntPtr, ByVal max As IntPtr) As Boolean
 #End Region
 End Class

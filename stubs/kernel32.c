@@ -3,8 +3,9 @@
  * is loaded with LD_PRELOAD. Linux has no working set to trim: it gives freed heap back to the
  * system instead and reports success. */
 #include <malloc.h>
+#include <stddef.h>
 
-int SetProcessWorkingSetSize(void *process, int minimum, int maximum)
+int SetProcessWorkingSetSize(void *process, size_t minimum, size_t maximum)
 {
     malloc_trim(0);
     return 1;

@@ -120,14 +120,20 @@ Public Class LanguageTests
     End Sub
 
     <Fact>
-    Public Sub Choose_ReadsPastTheMarkerInAnyCase_AndIndexZeroReadsNoFile()
+    Public Sub Choose_ReadsPastTheMarkerInAnyCase_ClosesAShortFile_AndIndexZeroReadsNoFile()
         ' Only a search that minds the letter case reaches the marker on the last line.
         MakeFile(Path.Combine(folder, "Test.txt"), "Heading", "[Translation]", "not shown",
                  "Language : Test{ENTER}Two", "Translated by : A{ENTER}B", "Webpage : w", "Email : e", "[TRANSLATION]")
+        Dim shortFile As String = Path.Combine(folder, "Short.txt")
+        MakeFile(shortFile, "[TRANSLATION]", "not shown", "Language : Short")
         Dim form As Global.Language.Language = Open()
 
         Choose(form, "Test")
         Assert.Equal({"Language : Test" & vbCrLf & "Two", "Translated by : A" & vbCrLf & "B", "Webpage : w", "Email : e"}, Labels(form))
+
+        ' A file that ends too soon fails, but is closed again.
+        Assert.Throws(Of NullReferenceException)(Sub() Choose(form, "Short"))
+        File.Open(shortFile, FileMode.Open, FileAccess.Write, FileShare.None).Close()
 
         ' There is no "Việt Nam.txt": reading one would throw.
         form.CbBlang.SelectedIndex = 0
