@@ -60,8 +60,7 @@ Public Class Language
     Private Sub Lb3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Lb3.Click
         ' Takes the text after the first colon and removes all spaces, so "Webpage : a b" opens
         ' "ab". With no colon, IndexOf gives -1 and the whole text is used.
-        Dim ad As Object = Lb3.Text.Substring(Lb3.Text.IndexOf(":") + 1).Replace(" ", "")
-        Diagnostics.Process.Start(ad)
+        Diagnostics.Process.Start(Lb3.Text.Substring(Lb3.Text.IndexOf(":") + 1).Replace(" ", ""))
     End Sub
 
     Private Sub Lb3_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Lb3.MouseEnter
