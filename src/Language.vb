@@ -73,9 +73,8 @@ Public Class Language
 
     Public Sub SetProcessWorkingSetSize()
         Try
-            Dim cProcess As Process = Process.GetCurrentProcess()
             ' Passing -1 for both sizes asks Windows to trim the process working set.
-            SetProcessWorkingSetSize(cProcess.Handle, -1, -1)
+            SetProcessWorkingSetSize(Process.GetCurrentProcess().Handle, -1, -1)
         Catch ex As Exception
             MsgBox(ex.ToString)
         End Try
